@@ -1,0 +1,56 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStrip1 As ToolStrip
+    Friend WithEvents cmdSelectServices As ToolStripButton
+    Friend WithEvents StatusStrip1 As StatusStrip
+    Friend WithEvents ToolStripStatusLabel1 As ToolStripStatusLabel
+    Friend WithEvents lblStatus As ToolStripStatusLabel
+    Friend WithEvents lstServices As ListView
+    Friend WithEvents Name_c As ColumnHeader
+    Friend WithEvents Running_c As ColumnHeader
+    Friend WithEvents TimerServices As Timer
+    Friend WithEvents cmdWindowsServices As ToolStripButton
+    Friend WithEvents ToolStripStatusLabel2 As ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel3 As ToolStripStatusLabel
+    Friend WithEvents lblOnTop As ToolStripStatusLabel
+    Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
+    Friend WithEvents StartToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents StopToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RestartToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As ToolStripSeparator
+    Friend WithEvents RemoveSelectedToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As ToolStripSeparator
+    Friend WithEvents CancelToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ChangeSelectionToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RefreshToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As ToolStripSeparator
+    Friend WithEvents cmdRefresh As ToolStripButton
+    Friend WithEvents TimerScheduledTask As Timer
+    Friend WithEvents DisableTheServiceToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents EnableTheServiceToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As ToolStripSeparator
+    Friend WithEvents Startup As ColumnHeader
+    Friend WithEvents cmdTimerServices As ToolStripButton
+    Friend WithEvents ExploreTheSourceFolderToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As ToolStripSeparator
+    Friend WithEvents path_c As ColumnHeader
+    Friend WithEvents UninstallTheServiceToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As ToolStripSeparator
+    Friend WithEvents SplitContainer1 As SplitContainer
+    Friend WithEvents ToolStrip2 As ToolStrip
+    Friend WithEvents cmdSelectProcesses As ToolStripButton
+    Friend WithEvents cmdRefreshProcesses As ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents ToolStripStatusLabel4 As ToolStripStatusLabel
+    Friend WithEvents ToolStripSplitButton1 As ToolStripSplitButton
+    Friend WithEvents HideProcessesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ShowProcessesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents lstProcesses As ListView
+    Friend WithEvents Process_Name As ColumnHeader
+    Friend WithEvents Process_Running As ColumnHeader
+    Friend WithEvents Process_Instance As ColumnHeader
+    Friend WithEvents TimerProcesses As Timer
+    Friend WithEvents ContextMenuStrip2 As ContextMenuStrip
+    Friend WithEvents KillToolStripMenuItem As ToolStripMenuItem
+End Class
