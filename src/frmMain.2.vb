@@ -331,7 +331,7 @@ Partial Public Class frmMain
                         li.SubItems(1).Text = "True"
                         li.BackColor = Color.LightGreen
                     Else
-                        If li.SubItems(2).Text = "Disabled" Then
+                        If sPath = "Disabled" Then
                             li.BackColor = Color.LightYellow
                         Else
                             li.SubItems(1).Text = "False"

@@ -1,8 +1,9 @@
 #!/usr/bin/env bash
 # Puts the command stand-ins of WindowsCommands.exe (stubs/WindowsCommands) in place, at run time,
-# under the names ServiceCheck runs them by: sc, sc.exe and SCHTASKS.exe in PATHDIR (Mono runs
-# "\sc.exe" and "\SCHTASKS.exe" as those plain names, looked up on PATH), explorer.exe in PATHDIR,
-# and /mmc.exe (Process.Start with shell execute maps "\mmc.exe" to that path).
+# under the names ServiceCheck runs them by: sc, sc.exe, \sc.exe and \SCHTASKS.exe in PATHDIR
+# (GetFolderPath(System) is "" under Mono, so System & "\sc.exe" is the plain name "\sc.exe",
+# looked up on PATH), explorer.exe in PATHDIR, and /mmc.exe (Process.Start with shell execute maps
+# "\mmc.exe" to that path).
 # Usage: stubs/commands.sh BINDIR PATHDIR [LOG]; with LOG, what explorer and mmc print is also
 # appended to LOG.
 set -e
@@ -14,8 +15,9 @@ wrap() {
     printf '#!/bin/sh\nmono "%s/WindowsCommands.exe" %s "$@" | tee -a "%s"\n' "$bin" "$2" "$log" > "$1"
     chmod +x "$1"
 }
-for name in sc sc.exe SCHTASKS.exe; do
-    printf '#!/bin/sh\nexec mono "%s/WindowsCommands.exe" %s "$@"\n' "$bin" "$(echo "$name" | sed 's/\.exe$//' | tr A-Z a-z)" > "$dir/$name"
+for name in sc sc.exe '\sc.exe' '\SCHTASKS.exe'; do
+    command=$(echo "${name#\\}" | sed 's/\.exe$//' | tr A-Z a-z)
+    printf '#!/bin/sh\nexec mono "%s/WindowsCommands.exe" %s "$@"\n' "$bin" "$command" > "$dir/$name"
     chmod +x "$dir/$name"
 done
 wrap "$dir/explorer.exe" explorer

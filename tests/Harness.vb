@@ -28,6 +28,8 @@ Friend Module Harness
     ''' <summary>Opens frmMain as the program does: its Load reads the files beside the exe.</summary>
     Public Function StartMain() As Global.ServiceCheck.frmMain
         Main.Show()
+        ' Under Xvfb no window manager activates the new window, as one does on a desktop.
+        Raise(Main, "OnActivated", EventArgs.Empty)
         Pump(0.3)
         Return Main
     End Function
@@ -183,7 +185,7 @@ Friend Module Harness
 
     ''' <summary>Runs the sc stand-in as a user would and returns what it printed.</summary>
     Public Function Sc(ParamArray asArguments As String()) As String
-        Dim oProcess As Process = Process.Start(New ProcessStartInfo("sc", String.Join(" ", asArguments.Select(Function(a) If(a.Contains(" "), """" & a & """", a)))) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim oProcess As Process = Process.Start(New ProcessStartInfo("sc", String.Join(" ", asArguments.Select(Function(a) If(a.Contains(" ") Or a.Contains("\"), """" & a & """", a)))) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Dim sOutput As String = oProcess.StandardOutput.ReadToEnd
         oProcess.WaitForExit()
         Return sOutput
@@ -202,7 +204,7 @@ Friend Module Harness
     End Function
 
     Public Function ServiceKey(ByVal sName As String) As RegistryKey
-        Return Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Services\" & sName)
+        Return WindowsStandIns.OpenMachineKey("SYSTEM\CurrentControlSet\Services\" & sName)
     End Function
 
     ''' <summary>The id of the service's running process, or 0.</summary>
