@@ -168,7 +168,17 @@ Friend Module Harness
             moUnexpected.Add(sText)
             oDialog.DialogResult = DialogResult.Cancel
         Else
-            moAnswers.Dequeue()(oDialog)
+            ' Run from the message queue, not inside this tick, so that a dialog the answer opens
+            ' is met by the next tick.
+            Dim oAnswer As Action(Of Form) = moAnswers.Dequeue()
+            oDialog.BeginInvoke(Sub()
+                                    Try
+                                        oAnswer(oDialog)
+                                    Catch ex As Exception
+                                        moUnexpected.Add(sText & " (answer failed: " & ex.Message & ")")
+                                        oDialog.DialogResult = DialogResult.Cancel
+                                    End Try
+                                End Sub)
         End If
     End Sub
 #End Region
