@@ -1,9 +1,10 @@
 #!/usr/bin/env bash
 # Puts the command stand-ins of WindowsCommands.exe (stubs/WindowsCommands) in place, at run time,
-# under the names ServiceCheck runs them by: sc, sc.exe, \sc.exe and \SCHTASKS.exe in PATHDIR
-# (GetFolderPath(System) is "" under Mono, so System & "\sc.exe" is the plain name "\sc.exe",
-# looked up on PATH), explorer.exe in PATHDIR, and /mmc.exe (Process.Start with shell execute maps
-# "\mmc.exe" to that path).
+# under the names ServiceCheck runs them by, in PATHDIR: sc, sc.exe, explorer.exe, and for
+# GetFolderPath(System) & "\sc.exe" (GetFolderPath is "" under Mono) both \sc.exe and sc.exe, as
+# Mono finds "\sc.exe" on PATH under that very name and then runs it with "\" turned to "/"; the
+# same for \SCHTASKS.exe and SCHTASKS.exe. Process.Start with shell execute maps "\mmc.exe" to
+# /mmc.exe, which is put there.
 # Usage: stubs/commands.sh BINDIR PATHDIR [LOG]; with LOG, what explorer and mmc print is also
 # appended to LOG.
 set -e
@@ -15,7 +16,7 @@ wrap() {
     printf '#!/bin/sh\nmono "%s/WindowsCommands.exe" %s "$@" | tee -a "%s"\n' "$bin" "$2" "$log" > "$1"
     chmod +x "$1"
 }
-for name in sc sc.exe '\sc.exe' '\SCHTASKS.exe'; do
+for name in sc sc.exe '\sc.exe' SCHTASKS.exe '\SCHTASKS.exe'; do
     command=$(echo "${name#\\}" | sed 's/\.exe$//' | tr A-Z a-z)
     printf '#!/bin/sh\nexec mono "%s/WindowsCommands.exe" %s "$@"\n' "$bin" "$command" > "$dir/$name"
     chmod +x "$dir/$name"
