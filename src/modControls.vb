@@ -579,7 +579,7 @@ Done:
         End Try
     End Sub
 
-    Public Function IsListViewItemInsideVisibleListView(ByRef MyListViewItem As ListViewItem) As Boolean
+    Public Function IsListViewItemInsideVisibleListView(ByVal MyListViewItem As ListViewItem) As Boolean
         IsListViewItemInsideVisibleListView = False
         Try
             ' A partly visible item counts as inside, which is why the sizing loops add 20 pixels
