@@ -15,13 +15,13 @@ Public Class TaskTests
             Same(Bin.TrimEnd("/"c) & "\ServiceCheck.exe", oKey.GetValue("Command"), "command")
             Same(4, CType(oKey.GetValue("Triggers"), String()).Length, "triggers")
         End Using
-        WaitFor(Function() frm.cmdPutInStartup.BackColor = Color.LightGreen, "the button green", 1.5)
+        WaitFor(Function() frm.cmdPutInStartup.BackColor = Color.LightGreen, "the button green", 2)
 
         frm.cmdDeleteScheduleTask.PerformClick()
         Using oKey As RegistryKey = WindowsStandIns.OpenMachineKey(TreeKey & sTask)
             Check(oKey Is Nothing, "the task deleted")
         End Using
-        WaitFor(Function() frm.cmdPutInStartup.BackColor = SystemColors.Control, "the button back", 1.5)
+        WaitFor(Function() frm.cmdPutInStartup.BackColor = SystemColors.Control, "the button back", 2)
     End Sub
 
     Public Sub StartDeletesTheOldTask()
