@@ -11,5 +11,5 @@ work=$(mktemp -d)
 trap 'rm -rf "$work"' EXIT
 "$root/stubs/commands.sh" "$bin" "$work/commands" "$work/commands.log"
 cd "$bin"
-HOME=$work MONO_REGISTRY_PATH=$work/registry MONO_IOMAP=all COMMANDS_LOG=$work/commands.log PATH="$work/commands:$PATH" \
+HOME=$work TMPDIR=$work MONO_REGISTRY_PATH=$work/registry MONO_IOMAP=all COMMANDS_LOG=$work/commands.log PATH="$work/commands:$PATH" \
     xvfb-run -a mono ServiceCheck.Tests.exe "$@" < /dev/null

@@ -10,13 +10,6 @@ Imports System.Text.RegularExpressions
 Namespace System.Management
 
     Public Enum AuthenticationLevel
-        Unchanged = -1
-        [Default] = 0
-        None = 1
-        Connect = 2
-        [Call] = 3
-        Packet = 4
-        PacketIntegrity = 5
         PacketPrivacy = 6
     End Enum
 

@@ -6,26 +6,16 @@
 Namespace Microsoft.Win32.TaskScheduler
 
     Public Enum TaskRunLevel
-        LUA = 0
         Highest = 1
     End Enum
 
     Public Enum TaskLogonType
-        None = 0
-        Password = 1
-        S4U = 2
         InteractiveToken = 3
-        Group = 4
-        ServiceAccount = 5
-        InteractiveTokenOrPassword = 6
     End Enum
 
     Public Enum TaskSessionStateChangeType
         ConsoleConnect = 1
-        ConsoleDisconnect = 2
         RemoteConnect = 3
-        RemoteDisconnect = 4
-        SessionLock = 7
         SessionUnlock = 8
     End Enum
 
@@ -79,10 +69,7 @@ Namespace Microsoft.Win32.TaskScheduler
     End Class
 
     Public Class Task
-        Public ReadOnly Property Name As String
-
-        Friend Sub New(ByVal sName As String)
-            Name = sName
+        Friend Sub New()
         End Sub
     End Class
 
@@ -93,7 +80,7 @@ Namespace Microsoft.Win32.TaskScheduler
                 oKey.SetValue("Command", String.Join(" ", definition.Actions.OfType(Of ExecAction).Select(Function(a) a.Path)))
                 oKey.SetValue("Triggers", definition.Triggers.Select(Function(t) t.ToString).ToArray, RegistryValueKind.MultiString)
             End Using
-            Return New Task(path)
+            Return New Task
         End Function
     End Class
 
@@ -112,7 +99,7 @@ Namespace Microsoft.Win32.TaskScheduler
         Public Function GetTask(ByVal taskPath As String) As Task
             Dim sName As String = taskPath.TrimStart("\"c)
             Using oKey As RegistryKey = WindowsStandIns.OpenMachineKey(WindowsStandIns.TasksKey & "\" & sName)
-                Return If(oKey Is Nothing, Nothing, New Task(sName))
+                Return If(oKey Is Nothing, Nothing, New Task)
             End Using
         End Function
 
