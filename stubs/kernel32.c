@@ -147,11 +147,10 @@ int WritePrivateProfileStringW(const char *section, const char *key, const char 
                                const char *file)
 {
     char *text = read_file(file), *name;
-    const char *section_end, *line, *head, *tail;
-    const char *empty = "";
+    const char *section_end, *line, *tail;
     FILE *f;
     if (!text)
-        text = strdup(empty);
+        text = strdup("");
     line = find_key(text, section, key, &section_end);
     name = unix_path(file);
     f = fopen(name, "wb");
@@ -163,9 +162,8 @@ int WritePrivateProfileStringW(const char *section, const char *key, const char 
     if (line) {
         /* Replace the key's line where it stands. */
         const char *end = strchr(line, '\n');
-        head = line;
         tail = end ? end + 1 : line + strlen(line);
-        fwrite(text, 1, head - text, f);
+        fwrite(text, 1, line - text, f);
         fprintf(f, "%s=%s\r\n", key, value);
         fputs(tail, f);
     } else if (section_end) {

@@ -30,8 +30,11 @@ Public Class StartTests
         Same("9", ReadIni("Settings", "miServicesRefresh", "dflt"), "a written value")
         WriteIni("Other", "name", "value")
         WriteIni("Settings", "miServicesRefresh", "12")
+        WriteIni("Settings", "chkUsage", "False")
         Same("12", ReadIni("SETTINGS", "MISERVICESREFRESH", "dflt"), "the second value, names without case")
         Same("value", ReadIni("Other", "name", ""), "a key of another section")
+        Same("False", ReadIni("Settings", "chkUsage", ""), "a key added to a section that another follows")
+        Same("[Settings]|miServicesRefresh=12|chkUsage=False|[Other]|name=value", SettingsIni.Replace(vbCr, "").Trim.Replace(vbLf, "|"), "the file")
         Same(1, SettingsIni.Split({vbLf}, StringSplitOptions.None).Count(Function(l) l.StartsWith("miServicesRefresh=")), "lines of the key")
     End Sub
 

@@ -122,17 +122,16 @@ Namespace System.Management
             Dim oMatch As Match = Regex.Match(moQuery.QueryString, "^\s*SELECT\s+\*\s+FROM\s+(\w+)(?:\s+WHERE\s+Name\s*=\s*'((?:[^'\\]|\\.)*)')?\s*$", RegexOptions.IgnoreCase)
             If Not oMatch.Success Then Throw New ArgumentException("Invalid query: " & moQuery.QueryString)
             Dim sName As String = Regex.Replace(oMatch.Groups(2).Value, "\\(.)", "$1")
-            Dim oObjects As IEnumerable(Of ManagementObject)
+            Dim bAll As Boolean = Not oMatch.Groups(2).Success
+            Dim oResult As New ManagementObjectCollection
             Select Case oMatch.Groups(1).Value.ToLower
                 Case "win32_service"
-                    oObjects = ServiceController.GetServices.Select(AddressOf ServiceObject)
+                    oResult.AddRange(ServiceController.GetServices.Where(Function(o) bAll OrElse String.Equals(o.ServiceName, sName, StringComparison.OrdinalIgnoreCase)).Select(AddressOf ServiceObject))
                 Case "win32_process"
-                    oObjects = Process.GetProcesses.Select(AddressOf ProcessObject)
+                    oResult.AddRange(Process.GetProcesses.Where(Function(o) bAll OrElse String.Equals(o.ProcessName & ".exe", sName, StringComparison.OrdinalIgnoreCase)).Select(AddressOf ProcessObject))
                 Case Else
                     Throw New ArgumentException("Invalid class: " & oMatch.Groups(1).Value)
             End Select
-            Dim oResult As New ManagementObjectCollection
-            oResult.AddRange(oObjects.Where(Function(o) Not oMatch.Groups(2).Success OrElse String.Equals(o("Name"), sName, StringComparison.OrdinalIgnoreCase)))
             Return oResult
         End Function
 
