@@ -16,10 +16,6 @@ Public Class ProcessTests
         Return String.Join(",", frm.lstProcesses.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
     End Function
 
-    Private Shared Function KillForm() As frmKillProcesses
-        Return Application.OpenForms.OfType(Of frmKillProcesses).Last
-    End Function
-
     Public Sub TimedRefreshCountsAndColoursEachProcess()
         Dim aiTwo As Integer() = {StartProcess("twoinst").Id, StartProcess("twoinst").Id}
         Dim iOne As Integer = StartProcess("oneinst").Id
