@@ -83,6 +83,7 @@ Partial Public Class frmMain
             chkServices.Checked = ReadIni("Settings", "chkServices", True)
             chkProcesses.Checked = ReadIni("Settings", "chkProcesses", True)
             chkUsage.Checked = ReadIni("Settings", "chkUsage", True)
+            If ReadIni("Settings", "ColapseProcessList", False) Then SplitContainer1.Panel2Collapsed = True
 
             SplitContainer1.SplitterDistance = GetSetting(My.Application.Info.AssemblyName, "Settings", "SplitterDistance", Me.Height / 2)
 
@@ -439,7 +440,7 @@ Partial Public Class frmMain
     Private Sub RemoveSelectedServiceFromTheList(Optional ByVal BypassQuestion As Boolean = False)
         Try
             If lstServices.SelectedItems.Count > 0 Then
-                If MsgBox("Are you sure?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Or BypassQuestion Then
+                If BypassQuestion OrElse MsgBox("Are you sure?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     For Each li As ListViewItem In lstServices.SelectedItems
                         li.Remove()
                     Next

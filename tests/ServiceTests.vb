@@ -108,7 +108,6 @@ Public Class ServiceTests
         Same("keepme,AnyDesk,Gr-Backup-Service,IISADMIN,MSSQL$MICROSOFT##WID,PcToSugarService,SnapshotLoaderService,Spooler,wuauserv", String.Join(",", ReadList("ServiceList.xml").Select(Function(r) r.Split("|"c)(0))), "saved after Insert Defaults")
         Same("Not Found", Row(frm.lstServices, "Spooler").SubItems(2).Text, "refreshed")
 
-        Answer(Reply(DialogResult.No))
         frm.DefaultServerToolStripMenuItem.PerformClick()
         CheckDialogsDone()
         Dim asSaved As String() = ReadList("ServiceList.xml").Select(Function(r) r.Split("|"c)(0)).ToArray

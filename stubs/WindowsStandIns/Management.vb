@@ -128,7 +128,13 @@ Namespace System.Management
                 Case "win32_service"
                     oResult.AddRange(ServiceController.GetServices.Where(Function(o) bAll OrElse String.Equals(o.ServiceName, sName, StringComparison.OrdinalIgnoreCase)).Select(AddressOf ServiceObject))
                 Case "win32_process"
-                    oResult.AddRange(Process.GetProcesses.Where(Function(o) bAll OrElse String.Equals(o.ProcessName & ".exe", sName, StringComparison.OrdinalIgnoreCase)).Select(AddressOf ProcessObject))
+                    For Each oProcess As Process In Process.GetProcesses
+                        Try
+                            If bAll OrElse String.Equals(oProcess.ProcessName & ".exe", sName, StringComparison.OrdinalIgnoreCase) Then oResult.Add(ProcessObject(oProcess))
+                        Catch ex As InvalidOperationException
+                            ' A process that ended while the list was read is left out, as WMI answers from one snapshot.
+                        End Try
+                    Next
                 Case Else
                     Throw New ArgumentException("Invalid class: " & oMatch.Groups(1).Value)
             End Select
