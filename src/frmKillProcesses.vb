@@ -45,7 +45,7 @@ Public Class frmKillProcesses
                     Dim RetVal(1) As String
                     objReturn.InvokeMethod("GetOwner", RetVal)
                     NewItem.SubItems.Add(RetVal(1) & "\" & RetVal(0))
-                    NewItem.SubItems.Add(objReturn.Properties("ExecutablePath").Value.ToString)
+                    NewItem.SubItems.Add(CStr(objReturn.Properties("ExecutablePath").Value))
 
                 End If
             Next
@@ -65,9 +65,13 @@ Public Class frmKillProcesses
                 If bContinue Then
                     For Each lbi As ListViewItem In ListView1.SelectedItems
                         ' Column 0 holds the process ID as text. A process that has already exited
-                        ' makes this throw, which skips the remaining items and the reload.
-                        Dim proc As Process = Process.GetProcessById(lbi.SubItems(0).Text)
-                        proc.Kill()
+                        ' or may not be killed is logged, and the remaining items are still killed.
+                        Try
+                            Dim proc As Process = Process.GetProcessById(lbi.SubItems(0).Text)
+                            proc.Kill()
+                        Catch ex As Exception
+                            WriteToErrorLog(msModuleName, "KillSelectedToolStripMenuItem_Click", ex.Message, Erl())
+                        End Try
                     Next
                 End If
 
@@ -86,8 +90,12 @@ Public Class frmKillProcesses
                 Dim bContinue As Boolean = ConfirmDeletion("Are you sure you want to kill all these processes?")
                 If bContinue Then
                     For Each lbi As ListViewItem In ListView1.Items
-                        Dim proc As Process = Process.GetProcessById(lbi.SubItems(0).Text)
-                        proc.Kill()
+                        Try
+                            Dim proc As Process = Process.GetProcessById(lbi.SubItems(0).Text)
+                            proc.Kill()
+                        Catch ex As Exception
+                            WriteToErrorLog(msModuleName, "cmdKillThemAll_Click", ex.Message, Erl())
+                        End Try
                     Next
                 End If
             End If

@@ -322,6 +322,7 @@ Partial Public Class frmMain
                     If GetServiceInformations(ServiceInformation) Then
                         li.SubItems(1).Text = ServiceInformation.Started
                         li.BackColor = IIf(ServiceInformation.Started, Color.LightGreen, Color.LightPink)
+                        If Not ServiceInformation.Started Then iFailedCount = iFailedCount + 1
                         li.SubItems(2).Text = ServiceInformation.StartMode
                         li.SubItems(3).Text = ServiceInformation.PathName
                         li.SubItems(4).Text = ServiceInformation.StartName
@@ -493,7 +494,7 @@ Partial Public Class frmMain
             If bCanContinue Then
                 bCanContinue = False
                 Dim updateSite = New WebClient
-                updateSite.DownloadFile("http://updates.example/zips/tools/ServiceCheck/ServiceCheck.install.exe", msTargetForDownloadUpdateFile)
+                updateSite.DownloadFile("https://updates.example/zips/tools/ServiceCheck/ServiceCheck.install.exe", msTargetForDownloadUpdateFile)
                 updateSite.Dispose()
                 updateSite = Nothing
                 Wait(1)

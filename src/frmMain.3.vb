@@ -159,6 +159,7 @@ Partial Public Class frmMain
 
             ' The timeout only starts once stdout has closed, because ReadToEnd returns only then.
             oP.WaitForExit(CInt(TimeOutInSeconds))
+            oP.Dispose()
             oP = Nothing
             bRetval = True
 
@@ -249,7 +250,7 @@ Partial Public Class frmMain
                 sPath = lstServices.SelectedItems(0).SubItems(3).Text
 
                 sPath = sPath.Replace("""", "")
-                If sPath.Contains(" ") Then
+                If sPath.Contains(" ") Or File.Exists(sPath) Then
                     ' If ".exe" is absent, InStr returns 0, the later Substring length becomes -1
                     ' and throws, and the exception is logged.
                     Dim InStrPos As Integer = InStr(sPath, ".exe")

@@ -113,6 +113,7 @@ Partial Public Class frmMain
 
                 ' Delete the key.
                 OpenKey.DeleteSubKey("Settings")
+                OpenKey.Close()
 
             End If
 

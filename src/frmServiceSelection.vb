@@ -145,6 +145,7 @@ Public Class frmServiceSelection
                     myListItem.SubItems.Add("")
                     myListItem.SubItems.Add("")
                     myListItem.SubItems.Add(CStr(ServiceID.Id))
+                    ServiceID.Dispose()
                 Next
                 ' Only processes are sorted by name. Services keep the order GetServices returns,
                 ' since Sorting is None.

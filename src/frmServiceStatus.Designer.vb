@@ -246,7 +246,7 @@ Partial Class frmServiceStatus
         Me.cmdRefresh.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.cmdRefresh.Name = "cmdRefresh"
         Me.cmdRefresh.Size = New System.Drawing.Size(63, 22)
-        Me.cmdRefresh.Text = "&Restart"
+        Me.cmdRefresh.Text = "Re&fresh"
         '
         'frmServiceStatus
         '

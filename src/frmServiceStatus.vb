@@ -110,6 +110,7 @@ Public Class frmServiceStatus
 
             'Must do this at the end
             If bCloseForm Then TimerClosing.Enabled = True
+            bLoadTheForm_RET = True
 
         Catch excep As Exception
             modErrorHandling.WriteToErrorLog(msModuleName, sMODULE_NAME, excep.Message, Erl())
@@ -149,7 +150,7 @@ Public Class frmServiceStatus
                     If mgtProperty.Name = "DisplayName" Then txtDisplayName.Text = mgtProperty.Value
                     If mgtProperty.Name = "ProcessId" Then txtProcessID.Text = mgtProperty.Value
                     If mgtProperty.Name = "State" Then txtState.Text = mgtProperty.Value
-                    If mgtProperty.Name = "Status" Then txtState.Text = mgtProperty.Value
+                    If mgtProperty.Name = "Status" AndAlso txtStatus.Text = "" Then txtStatus.Text = mgtProperty.Value
                     If mgtProperty.Name = "Description" Then txtDescription.Text = mgtProperty.Value
                 Next
             Next
@@ -187,6 +188,7 @@ Public Class frmServiceStatus
             ' Kill is enabled only while a positive process ID is shown.
             Dim iProcessID As Integer = MakeZeroIfNull(txtProcessID.Text, "")
             cmdKill.Enabled = iProcessID > 0
+            controller.Dispose()
 
         Catch excep As Exception
             WriteToErrorLog(msModuleName, "Timer1_Tick", excep.Message, Erl)

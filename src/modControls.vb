@@ -40,6 +40,7 @@ Module modControls
                     MyComboBox.Items.Add(New ComboBoxItem(rdr.Item(sIDField).ToString, rdr.Item(sTextField).ToString))
                 Loop
             End If
+            rdr.Close()
             Return True
         Catch ex As Exception
             Return False
@@ -134,7 +135,7 @@ Module modControls
 
     Public Function ComboEntryExists(ByVal MyComboBox As ComboBox, ByVal sText As String) As Boolean
         Try
-            For i As Integer = 0 To MyComboBox.Items.Count
+            For i As Integer = 0 To MyComboBox.Items.Count - 1
                 ' The comparison ignores case, and items are read late-bound, so they need a Text
                 ' member.
                 If MyComboBox.Items(i).Text.ToString.ToUpper = sText.ToUpper Then Return True
@@ -148,7 +149,7 @@ Module modControls
     Public Function SelectComboItemByValue(ByVal MyComboBox As Object, ByVal sValue As String) As Boolean
         SelectComboItemByValue = False
         Try
-            For i As Integer = 0 To CInt(MyComboBox.Items.Count)
+            For i As Integer = 0 To CInt(MyComboBox.Items.Count) - 1
                 Dim x As Object = MyComboBox.Items(i)
                 ' Matches on Value, not the displayed Text, ignoring case.
                 If x.Value.ToString.ToUpper = sValue.ToUpper Then
@@ -206,7 +207,7 @@ Module modControls
         If KeyCode.KeyCode = Keys.Back Then Exit Sub
 
         With MyCombobox
-            For i = 0 To .Items.Count
+            For i = 0 To .Items.Count - 1
                 If UCase(Left(MyCombobox.Items(i).text, BSel)) = UCase(.Tag) Then
                     MyCombobox.Text = MyCombobox.Items(i).text
 
@@ -340,6 +341,7 @@ errors:
                 End If
             Next
             Clipboard.SetText(sAll)
+            CopyListViewToClipBoard = True
         Catch ex As Exception
             WriteToErrorLog(msModuleName, "CopyListViewToClipBoard", ex.Message, Erl())
         End Try
@@ -360,6 +362,7 @@ errors:
             imgAttribute.SetColorMatrix(colormatrix, Imaging.ColorMatrixFlag.[Default], Imaging.ColorAdjustType.Bitmap)
             graphics__1.DrawImage(img, New Rectangle(0, 0, bmP.Width, bmP.Height), 0, 0, img.Width, img.Height, GraphicsUnit.Pixel, imgAttribute)
             graphics__1.Dispose()
+            imgAttribute.Dispose()
         Catch ex As Exception
             WriteToErrorLog(msModuleName, "ChangeOpacity", ex.Message, Erl())
         End Try
@@ -409,6 +412,7 @@ errors:
                 If sID = xItem.SubItems(IdColumnNumber).Text Then
                     xItem.Selected = True
                     xItem.EnsureVisible()
+                    SelectItemInListViewByID = True
                     GoTo Done
                 End If
             Next

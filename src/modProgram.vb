@@ -67,7 +67,7 @@ Module modProgram
                 If IsNumeric(oValue) Then
                     dReturnValue = CDbl(oValue)
                 Else
-                    If ValueIfNull <> "" Then dReturnValue = CDbl(ValueIfNull)
+                    If CStr(ValueIfNull) <> "" Then dReturnValue = CDbl(ValueIfNull)
                 End If
             End If
         Catch ex As Exception

@@ -104,6 +104,7 @@ Module modServices
             sTextReturned = myProcess.StandardOutput.ReadToEnd()
             ' The wait result is ignored; True means the process started and its output was read.
             myProcess.WaitForExit(TimeOutInSeconds)
+            myProcess.Dispose()
             myProcess = Nothing
             bReturn = True
         Catch ex As Exception
@@ -260,7 +261,7 @@ Module modServices
         Try
             Dim sText As String = ""
             sText = "" & vbCrLf
-            sText += "powershell Set-ExecutionPolicy RemoteSigned  | echo $shell.sendkeys(""Y"")" & vbCrLf
+            sText += "powershell Set-ExecutionPolicy RemoteSigned -Force" & vbCrLf
 
             Dim sFilePath As String = My.Application.Info.DirectoryPath & "\SetRight.bat"
             If WriteTextToFile(sText, sFilePath) Then
@@ -326,7 +327,7 @@ Module modServices
             Select Case MyFunction
                 Case ServiceFunction_enum.Install_e
                     'Create the service and set the auto start
-                    Dim sArguments As String = " create " & ServiceName & " binPath= " & sServicePath & " DisplayName= """ & IIf(sDisplayName = "", ServiceName, sDisplayName) & """ start= auto"
+                    Dim sArguments As String = " create " & ServiceName & " binPath= """ & sServicePath.Replace("""", "\""") & """ DisplayName= """ & IIf(sDisplayName = "", ServiceName, sDisplayName) & """ start= auto"
                     Dim sText As String = ""
                     ' sc create syntax needs the spaces after "binPath=", "DisplayName=" and
                     ' "start=". The display name falls back to the service name.
@@ -401,6 +402,7 @@ Module modServices
                         End If
                     End If
             End Select
+            MyService.Dispose()
 
         Catch ex As Exception
             Debug.Print(ex.Message)

@@ -123,7 +123,7 @@ Public Class ServiceTests
         frm.StartToolStripMenuItem.PerformClick()
         Check(ServicePid("ctlsvc") > 0, "the service running")
         Dim oStatus As frmServiceStatus = StatusForm()
-        Same("ctlsvc|ctlsvc Display|Done", oStatus.txtName.Text & "|" & oStatus.txtDisplayName.Text & "|" & oStatus.lblStatus.Text, "status form")
+        Same("ctlsvc|ctlsvc Display|Running|Done", oStatus.txtName.Text & "|" & oStatus.txtDisplayName.Text & "|" & oStatus.txtState.Text & "|" & oStatus.lblStatus.Text, "status form")
         WaitFor(Function() oStatus.txtStatus.Text = "Running", "the live status")
         WaitFor(Function() oStatus.IsDisposed, "the status form to close itself", 8)
         Dim iFirst As Integer = ServicePid("ctlsvc")

@@ -5,7 +5,7 @@
 Public Class StartTests
 
     Public Sub StartShowsTheSettingsAndListsBesideTheExe()
-        File.WriteAllText(BinFile("Settings.ini"), "[Settings]" & vbCrLf & "miServicesRefresh=7" & vbCrLf & "chkProcesses=False" & vbCrLf & "chkUsage=False" & vbCrLf)
+        File.WriteAllText(BinFile("Settings.ini"), "[Settings]" & vbCrLf & "miServicesRefresh=7" & vbCrLf & "miProcessesRefresh=soon" & vbCrLf & "chkProcesses=False" & vbCrLf & "chkUsage=False" & vbCrLf)
         WriteServiceList("alpha", "beta")
         WriteProcessList("gamma:Yes")
 
@@ -15,9 +15,10 @@ Public Class StartTests
         Same("gamma", frm.lstProcesses.Items(0).Text, "process listed")
         Check(frm.SplitContainer1.Panel2Collapsed And frm.SplitContainer2.Panel2Collapsed, "the processes and usage panes hidden")
         Check(Not frm.SplitContainer1.Panel1Collapsed, "the services pane shown")
-        Answer(Reply(DialogResult.Cancel))
+        Answer(Reply(DialogResult.Cancel), Reply(DialogResult.Cancel))
         frm.cmdTimerServices.PerformClick()
-        Same("7", Shown.Single, "refresh seconds offered")
+        frm.cmdTimerProcesses.PerformClick()
+        Same("7|3", String.Join("|", Shown), "refresh seconds offered, the default for text that is no number")
         CheckDialogsDone()
         Check(Not File.Exists(BinFile("ErrorLog.txt")), "no error logged, but: " & If(File.Exists(BinFile("ErrorLog.txt")), File.ReadAllText(BinFile("ErrorLog.txt")), ""))
     End Sub
