@@ -18,6 +18,7 @@ Public Class frmKillProcesses
 
             ' Blocks until the dialog closes; the list is loaded first so it opens filled.
             Me.ShowDialog(CallingForm)
+            bRetVal = True
         Catch ex As Exception
             WriteToErrorLog(msModuleName, "LoadTheForm", ex.Message, Erl())
         End Try
