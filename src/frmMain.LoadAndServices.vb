@@ -14,13 +14,20 @@ Partial Public Class frmMain
 
     Private msModuleName As String = "frmMain"
 
+    ' For handling timers.
+    '##-- Seconds for first refresh
     Private miServicesSeconds As Integer = 3
+    '##-- Seconds for next refreshes
     Private miServicesRefresh As Integer = 3
 
+    '##-- Seconds for first refresh
     Private miProcessesSeconds As Integer = 3
+    '##-- Seconds for next refreshes
     Private miProcessesRefresh As Integer = 3
 
+    '##-- Seconds for first refresh
     Private miUsageSeconds As Integer = 3
+    '##-- Seconds for next refreshes
     Private miUsageRefresh As Integer = 3
 
     Private mbOkToSetWidth As Boolean = False
@@ -31,6 +38,7 @@ Partial Public Class frmMain
 
     Private moServiceList As ListView = New ListView()
 
+    ' To be able to control showing services, processes, usage pc.
     Private mbShowingServices As Boolean = True
     Private mbShowingProcesses As Boolean = True
     Private mbShowingUsage As Boolean = False

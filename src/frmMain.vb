@@ -10,20 +10,6 @@ Imports Microsoft.Win32.TaskScheduler
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    ' For handling timers.
-    '##-- Seconds for first refresh
-
-    '##-- Seconds for next refreshes
-
-    '##-- Seconds for first refresh
-    '##-- Seconds for next refreshes
-
-    '##-- Seconds for first refresh
-    '##-- Seconds for next refreshes
-
-
-    ' To be able to control showing services, processes, usage pc.
-
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
