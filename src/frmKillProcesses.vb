@@ -32,8 +32,8 @@ Public Class frmKillProcesses
             ListView1.Items.Clear()
 
             Dim objsel As New SelectQuery("Win32_Process")
-            Dim objOBjectSearcher As New ManagementObjectSearcher(objsel)
-            For Each objReturn As ManagementObject In objOBjectSearcher.Get()
+            Dim objObjectSearcher As New ManagementObjectSearcher(objsel)
+            For Each objReturn As ManagementObject In objObjectSearcher.Get()
                 Console.WriteLine(objReturn.Properties("Name").Value)
                 ' Case-insensitive substring match on the name plus a dot, so "svc" matches
                 ' "svc.exe" and "mysvc.exe" but not "svchost.exe".

@@ -290,7 +290,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Timer tick that counts down and refreshes the services list
     ''' </summary>
-    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles TimerServices.Tick
+    Private Sub TimerServices_Tick(sender As Object, e As EventArgs) Handles TimerServices.Tick
         Try
             miServicesSeconds = miServicesSeconds - 1
             lblStatus.Text = miServicesSeconds
@@ -302,7 +302,7 @@ Partial Public Class frmMain
                 TimerServices.Enabled = True
             End If
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "Timer1_Tick", ex.Message, Erl())
+            WriteToErrorLog(msModuleName, "TimerServices_Tick", ex.Message, Erl())
         End Try
     End Sub
     Private Sub RefreshTheServicesList()

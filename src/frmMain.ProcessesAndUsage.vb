@@ -327,7 +327,7 @@ Partial Public Class frmMain
             End If
 
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "cmdTimer_Click", ex.Message, Erl)
+            WriteToErrorLog(msModuleName, "cmdTimerProcesses_Click", ex.Message, Erl)
         End Try
 
     End Sub
@@ -385,7 +385,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub Timer1Second_Tick(sender As Object, e As EventArgs) Handles TimerUsage.Tick
+    Private Sub TimerUsage_Tick(sender As Object, e As EventArgs) Handles TimerUsage.Tick
 
         Dim lngSize As Long = 0
         Dim lngFreeSpace As Long = 0
@@ -500,7 +500,7 @@ Partial Public Class frmMain
             ' Erl reports the last numbered label reached in this method, so the labels inside the
             ' Try show which reading failed. This handler does not re-enable TimerUsage, so after
             ' an exception usage updates stop until cmdGo turns the timer on again.
-            WriteToErrorLog(msModuleName, "TimerDrives_Tick", ex.Message, Erl)
+            WriteToErrorLog(msModuleName, "TimerUsage_Tick", ex.Message, Erl)
             Debug.Print(CStr(lngSize + lngFreeSpace + lngUsedSpace))
         Finally
             ' This repaints on every tick, not only when the countdown reaches zero, so the

@@ -22,17 +22,17 @@ Partial Public Class frmMain
     Public Sub RunAsUser(myApp As String)
         Try
 
-            Dim I As Process = New Process()
-            I.StartInfo.UseShellExecute = True
-            I.StartInfo.WindowStyle = ProcessWindowStyle.Normal
+            Dim oProcess As Process = New Process()
+            oProcess.StartInfo.UseShellExecute = True
+            oProcess.StartInfo.WindowStyle = ProcessWindowStyle.Normal
 
             'create a process using current user credentials
-            I.StartInfo.FileName = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Windows), "explorer.exe")
-            I.StartInfo.Verb = ""
+            oProcess.StartInfo.FileName = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Windows), "explorer.exe")
+            oProcess.StartInfo.Verb = ""
             'Set the application to start
-            I.StartInfo.Arguments = myApp
+            oProcess.StartInfo.Arguments = myApp
             'Start the process 
-            I.Start()
+            oProcess.Start()
         Catch ex As Exception
             WriteToErrorLog(msModuleName, "RunAsUser", ex.Message, Erl())
         End Try
@@ -143,24 +143,24 @@ Partial Public Class frmMain
             TimeOutInSeconds = TimeOutInSeconds * 1000 '(in milliseconds)
 
 
-            Dim oIi As New ProcessStartInfo
-            oIi.FileName = sProcToRun
-            oIi.UseShellExecute = False
-            oIi.Arguments = sArgument
-            oIi.RedirectStandardOutput = True
-            oIi.RedirectStandardError = False
-            oIi.WindowStyle = ProcessWindowStyle.Normal
-            oIi.CreateNoWindow = False
+            Dim oStartInfo As New ProcessStartInfo
+            oStartInfo.FileName = sProcToRun
+            oStartInfo.UseShellExecute = False
+            oStartInfo.Arguments = sArgument
+            oStartInfo.RedirectStandardOutput = True
+            oStartInfo.RedirectStandardError = False
+            oStartInfo.WindowStyle = ProcessWindowStyle.Normal
+            oStartInfo.CreateNoWindow = False
 
 
-            Dim oP As Process = System.Diagnostics.Process.Start(oIi)
+            Dim oProcess As Process = System.Diagnostics.Process.Start(oStartInfo)
 
-            sTextReturned = oP.StandardOutput.ReadToEnd
+            sTextReturned = oProcess.StandardOutput.ReadToEnd
 
             ' The timeout only starts once stdout has closed, because ReadToEnd returns only then.
-            oP.WaitForExit(CInt(TimeOutInSeconds))
-            oP.Dispose()
-            oP = Nothing
+            oProcess.WaitForExit(CInt(TimeOutInSeconds))
+            oProcess.Dispose()
+            oProcess = Nothing
             bRetval = True
 
         Catch ex As Exception
@@ -172,7 +172,7 @@ Partial Public Class frmMain
         Return bRetval
     End Function
 
-    Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles TimerScheduledTask.Tick
+    Private Sub TimerScheduledTask_Tick(sender As Object, e As EventArgs) Handles TimerScheduledTask.Tick
         ' The button turns green while a task with the auto-start name is registered.
         If ScheduledTaskExists(msAutoStartName) Then
             cmdPutInStartup.BackColor = Color.LightGreen
@@ -224,7 +224,7 @@ Partial Public Class frmMain
     End Sub
 
   
-    Private Sub cmdTimer_Click(sender As Object, e As EventArgs) Handles cmdTimerServices.Click
+    Private Sub cmdTimerServices_Click(sender As Object, e As EventArgs) Handles cmdTimerServices.Click
         Try
             ' Only a positive number is saved and applied. If the conversion fails, the exception
             ' is logged and the interval is left unchanged.
@@ -238,7 +238,7 @@ Partial Public Class frmMain
                 miServicesSeconds = miServicesRefresh
             End If
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "cmdTimer_Click", ex.Message, Erl())
+            WriteToErrorLog(msModuleName, "cmdTimerServices_Click", ex.Message, Erl())
         End Try
     End Sub
 
@@ -339,13 +339,13 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub ListView1_MouseUp(sender As Object, e As MouseEventArgs) Handles lstServices.MouseUp
+    Private Sub lstServices_MouseUp(sender As Object, e As MouseEventArgs) Handles lstServices.MouseUp
         If lstServices.SelectedItems.Count > 0 Then
-            Dim sServiceName As String = lstServices.SelectedItems(0).SubItems(2).Text
+            Dim sStartup As String = lstServices.SelectedItems(0).SubItems(2).Text
 
             ' Column 2 reading "Not Found" means there is no installed service to remove, so
             ' Uninstall is disabled.
-            UninstallTheServiceToolStripMenuItem.Enabled = If(sServiceName = "Not Found", False, True)
+            UninstallTheServiceToolStripMenuItem.Enabled = If(sStartup = "Not Found", False, True)
 
         End If
     End Sub
@@ -466,26 +466,26 @@ Partial Public Class frmMain
 
                 Dim sProcessName As String = dr.ItemArray(0).ToString
 
-                For Each glProc As Process In aProcs
-                    If sProcessName.ToUpper = glProc.ProcessName.ToUpper Then
+                For Each oProcess As Process In aProcs
+                    If sProcessName.ToUpper = oProcess.ProcessName.ToUpper Then
                         dr(1) = "True"
 
-                        Dim iProcCount As Integer = Process.GetProcessesByName(glProc.ProcessName).Length
+                        Dim iProcCount As Integer = Process.GetProcessesByName(oProcess.ProcessName).Length
 
 
                         dr(2) = iProcCount
 
-                        If Process.GetProcessesByName(glProc.ProcessName).Length > 1 Then
-                            Dim glProcOv() As Process = Process.GetProcessesByName(glProc.ProcessName)
+                        If Process.GetProcessesByName(oProcess.ProcessName).Length > 1 Then
+                            Dim aoInstances() As Process = Process.GetProcessesByName(oProcess.ProcessName)
 
                             Dim sProcIDs As String = ""
-                            For Each glProcOv2 As Process In glProcOv
-                                sProcIDs = sProcIDs & glProcOv2.Id & ","
+                            For Each oInstance As Process In aoInstances
+                                sProcIDs = sProcIDs & oInstance.Id & ","
                             Next
                             sProcIDs = sProcIDs.Substring(0, sProcIDs.Length - 1)
                             dr(3) = sProcIDs
                         Else
-                            dr(3) = glProc.Id
+                            dr(3) = oProcess.Id
                         End If
 
                     End If
@@ -559,34 +559,34 @@ Partial Public Class frmMain
             For Each cListViewItem As ListViewItem In lstProcesses.Items
                 Dim sProcessName As String = cListViewItem.Text
 
-                For Each glProc As Process In aProcs
+                For Each oProcess As Process In aProcs
                     ' Names are compared without case. ProcessName has no ".exe", so list entries
                     ' must omit it too.
-                    If sProcessName.ToUpper = glProc.ProcessName.ToUpper Then
+                    If sProcessName.ToUpper = oProcess.ProcessName.ToUpper Then
                         cListViewItem.BackColor = Color.LightGreen
                         cListViewItem.SubItems(1).Text = "True"
 
                         ' The count and the IDs come from a fresh query, so they can differ
                         ' slightly from the aProcs snapshot.
-                        Dim iProcCount As Integer = Process.GetProcessesByName(glProc.ProcessName).Length
+                        Dim iProcCount As Integer = Process.GetProcessesByName(oProcess.ProcessName).Length
 
                         cListViewItem.SubItems(2).Text = CStr(iProcCount)
 
                         ' With several instances, the IDs are joined with commas, e.g. 412 and 988
                         ' give "412,988". The trailing comma is then cut off.
-                        If Process.GetProcessesByName(glProc.ProcessName).Length > 1 Then
-                            Dim glProcOv() As Process = Process.GetProcessesByName(glProc.ProcessName)
+                        If Process.GetProcessesByName(oProcess.ProcessName).Length > 1 Then
+                            Dim aoInstances() As Process = Process.GetProcessesByName(oProcess.ProcessName)
 
                             Dim sProcIDs As String = ""
-                            For Each glProcOv2 As Process In glProcOv
-                                sProcIDs = sProcIDs & glProcOv2.Id & ","
+                            For Each oInstance As Process In aoInstances
+                                sProcIDs = sProcIDs & oInstance.Id & ","
                             Next
                             sProcIDs = sProcIDs.Substring(0, sProcIDs.Length - 1)
 
                             cListViewItem.SubItems(3).Text = sProcIDs
 
                         Else
-                            cListViewItem.SubItems(3).Text = CStr(glProc.Id)
+                            cListViewItem.SubItems(3).Text = CStr(oProcess.Id)
                         End If
 
                     End If

@@ -282,7 +282,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub GainAccessToServiceToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GainAccessToServiceToolStripMenuItem.Click
-        Dim lsDummy As String
+        Dim lsOutput As String
         Try
 
             If lstServices.SelectedItems.Count > 0 Then
@@ -293,15 +293,15 @@ Partial Public Class frmMain
                 ' service name.
                 lsServiceName = lstServices.SelectedItems(index:=0).SubItems(0).Text
 
-                lsDummy = ""
+                lsOutput = ""
 
                 ' Quotes are stripped from the name so it cannot break out of the quoted argument
                 ' to sc.exe. The command replaces the service's whole security descriptor with the
-                ' fixed SDDL string that follows. Output comes back in lsDummy and is shown only
+                ' fixed SDDL string that follows. Output comes back in lsOutput and is shown only
                 ' when the call returns True.
-                If RunMyProcessAndReturnText("sc.exe", "sdset """ & lsServiceName.Replace("""", "") & """ D:(A;;CCLCSWLORC;;;AU)(A;;CCDCLCSWRPWPDTLOCRSDRCWDWO;;;BA)(A;;CCDCLCSWRPWPDTLOCRSDRCWDWO;;;SY)(A;;CCLCSWLORC;;;BU)S:(AU;FA;CCDCLCSWRPWPDTLOCRSDRCWDWO;;;WD)", lsDummy, 216000L) Then
+                If RunMyProcessAndReturnText("sc.exe", "sdset """ & lsServiceName.Replace("""", "") & """ D:(A;;CCLCSWLORC;;;AU)(A;;CCDCLCSWRPWPDTLOCRSDRCWDWO;;;BA)(A;;CCDCLCSWRPWPDTLOCRSDRCWDWO;;;SY)(A;;CCLCSWLORC;;;BU)S:(AU;FA;CCDCLCSWRPWPDTLOCRSDRCWDWO;;;WD)", lsOutput, 216000L) Then
 
-                    MsgBox(lsDummy)
+                    MsgBox(lsOutput)
 
                 End If
 

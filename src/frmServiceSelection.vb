@@ -139,13 +139,13 @@ Public Class frmServiceSelection
                 Next
             Else 'get processes
                 Dim myProcesses() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcesses
-                For Each ServiceID As System.Diagnostics.Process In myProcesses
+                For Each myProcess As System.Diagnostics.Process In myProcesses
                     Dim myListItem As New ListViewItem 'get the blank version
-                    myListItem = ListView1.Items.Add(ServiceID.ProcessName)
+                    myListItem = ListView1.Items.Add(myProcess.ProcessName)
                     myListItem.SubItems.Add("")
                     myListItem.SubItems.Add("")
-                    myListItem.SubItems.Add(CStr(ServiceID.Id))
-                    ServiceID.Dispose()
+                    myListItem.SubItems.Add(CStr(myProcess.Id))
+                    myProcess.Dispose()
                 Next
                 ' Only processes are sorted by name. Services keep the order GetServices returns,
                 ' since Sorting is None.

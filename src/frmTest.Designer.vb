@@ -24,8 +24,8 @@ Partial Class frmTest
     Private Sub InitializeComponent()
         Me.ListView1 = New System.Windows.Forms.ListView()
         Me.Col1_c = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
-        Me.Fuck_2 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
-        Me.Damn_3 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
+        Me.Col2_c = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
+        Me.Col3_c = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.TextBox1 = New System.Windows.Forms.TextBox()
         Me.TextBox2 = New System.Windows.Forms.TextBox()
         Me.TextBox3 = New System.Windows.Forms.TextBox()
@@ -35,7 +35,7 @@ Partial Class frmTest
         '
         'ListView1
         '
-        Me.ListView1.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.Col1_c, Me.Fuck_2, Me.Damn_3})
+        Me.ListView1.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.Col1_c, Me.Col2_c, Me.Col3_c})
         Me.ListView1.HideSelection = False
         Me.ListView1.Location = New System.Drawing.Point(30, 106)
         Me.ListView1.Name = "ListView1"
@@ -49,14 +49,14 @@ Partial Class frmTest
         Me.Col1_c.Text = "shsfgh"
         Me.Col1_c.Width = 91
         '
-        'Fuck_2
+        'Col2_c
         '
-        Me.Fuck_2.Text = "xvb"
-        Me.Fuck_2.Width = 91
+        Me.Col2_c.Text = "xvb"
+        Me.Col2_c.Width = 91
         '
-        'Damn_3
+        'Col3_c
         '
-        Me.Damn_3.Text = "3457y"
+        Me.Col3_c.Text = "3457y"
         '
         'TextBox1
         '
@@ -121,8 +121,8 @@ Partial Class frmTest
 
     Friend WithEvents ListView1 As ListView
     Friend WithEvents Col1_c As ColumnHeader
-    Friend WithEvents Fuck_2 As ColumnHeader
-    Friend WithEvents Damn_3 As ColumnHeader
+    Friend WithEvents Col2_c As ColumnHeader
+    Friend WithEvents Col3_c As ColumnHeader
     Friend WithEvents TextBox1 As TextBox
     Friend WithEvents TextBox2 As TextBox
     Friend WithEvents TextBox3 As TextBox

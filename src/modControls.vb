@@ -351,7 +351,7 @@ errors:
         ' The result is always this bitmap, the same size as img. On failure it is returned blank.
         Dim bmP As New Bitmap(img.Width, img.Height)
         Try
-            Dim graphics__1 As Graphics = Graphics.FromImage(bmP)
+            Dim oGraphics As Graphics = Graphics.FromImage(bmP)
 
             Dim colormatrix As New Imaging.ColorMatrix()
             ' A new ColorMatrix is the identity, and Matrix33 scales alpha: 1 leaves the image
@@ -360,8 +360,8 @@ errors:
 
             Dim imgAttribute As New Imaging.ImageAttributes()
             imgAttribute.SetColorMatrix(colormatrix, Imaging.ColorMatrixFlag.[Default], Imaging.ColorAdjustType.Bitmap)
-            graphics__1.DrawImage(img, New Rectangle(0, 0, bmP.Width, bmP.Height), 0, 0, img.Width, img.Height, GraphicsUnit.Pixel, imgAttribute)
-            graphics__1.Dispose()
+            oGraphics.DrawImage(img, New Rectangle(0, 0, bmP.Width, bmP.Height), 0, 0, img.Width, img.Height, GraphicsUnit.Pixel, imgAttribute)
+            oGraphics.Dispose()
             imgAttribute.Dispose()
         Catch ex As Exception
             WriteToErrorLog(msModuleName, "ChangeOpacity", ex.Message, Erl())
@@ -538,19 +538,19 @@ Done:
         End Try
     End Function
 
-    Public Sub ResizePanelsWithListview(ByRef MySplitContainder As SplitContainer, ByRef MyListView As ListView)
+    Public Sub ResizePanelsWithListview(ByRef MySplitContainer As SplitContainer, ByRef MyListView As ListView)
         Try
             ' Starts at 1, then grows in 5-pixel steps from 10 until the last item shows, and adds
             ' 20 pixels of margin. For example, visible at 135 gives 155. An empty list leaves the
             ' splitter at 1. A distance the container cannot take throws, ends the search and is
             ' logged.
-            MySplitContainder.SplitterDistance = 1
+            MySplitContainer.SplitterDistance = 1
             If MyListView.Items.Count > 0 Then
                 Dim i As Integer = 10
                 Do
-                    MySplitContainder.SplitterDistance = i
+                    MySplitContainer.SplitterDistance = i
                     If IsListViewItemInsideVisibleListView(MyListView.Items(MyListView.Items.Count - 1)) Then
-                        MySplitContainder.SplitterDistance = i + 20
+                        MySplitContainer.SplitterDistance = i + 20
                         Exit Do
                     End If
                     i += 5

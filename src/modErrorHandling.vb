@@ -5,12 +5,12 @@ Module modErrorHandling
     ''' Writes one entry to ErrorLog.txt beside the executable. Any failure returns False instead of
     ''' throwing, so a caller's Catch block cannot raise a second error while logging.
     ''' </summary>
-    Public Function WriteToErrorLog(ByVal sModulemName As String, ByVal sRoutine As String, ByVal sText As String, Optional ByVal ERL As Long = 0) As Boolean
+    Public Function WriteToErrorLog(ByVal sModuleName As String, ByVal sRoutine As String, ByVal sText As String, Optional ByVal ERL As Long = 0) As Boolean
         Dim bSucceed As Boolean = False
         Try
             Dim sError As String = ""
             sError &= "Date/Time: " & Format(Now, "yyyy-MM-dd HH:mm:ss") & vbNewLine
-            sError &= "Module Name: " & sModulemName & vbNewLine
+            sError &= "Module Name: " & sModuleName & vbNewLine
             sError &= "Routine: " & sRoutine & vbNewLine
             sError &= "Line Number: " & ERL & vbNewLine
             sError &= "Message: " & sText & vbNewLine
