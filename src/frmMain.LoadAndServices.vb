@@ -138,14 +138,14 @@ Partial Public Class frmMain
             LoadColumnWidth(lstServices)
             rsli.ReSetSelectedRows()
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "LoadTheList", ex.Message, Erl())
+            WriteToErrorLog(msModuleName, "LoadServiceList", ex.Message, Erl())
         End Try
     End Sub
     Private Sub LoadProcessList()
         Try
             Call XMLToListView(lstProcesses, gsXmlFileProcesses, True)
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "LoadTheList", ex.Message, Erl())
+            WriteToErrorLog(msModuleName, "LoadProcessList", ex.Message, Erl())
         End Try
     End Sub
     Private Sub cmdSelectServices_Click(sender As Object, e As EventArgs) Handles cmdSelectServices.Click
@@ -368,7 +368,7 @@ Partial Public Class frmMain
             End If
 
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "RefreshTheList", ex.Message, Erl())
+            WriteToErrorLog(msModuleName, "RefreshTheServicesList", ex.Message, Erl())
         End Try
 
     End Sub
@@ -459,7 +459,7 @@ Partial Public Class frmMain
                 End If
             End If
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "StopToolStripMenuItem_Click", ex.Message, Erl())
+            WriteToErrorLog(msModuleName, "RemoveSelectedServiceFromTheList", ex.Message, Erl())
         End Try
     End Sub
     Private Sub RemoveSelectedServiceInMoServicesList(ByVal sServiceName As String)
@@ -472,7 +472,7 @@ Partial Public Class frmMain
                 End If
             Next
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "StopToolStripMenuItem_Click", ex.Message, Erl())
+            WriteToErrorLog(msModuleName, "RemoveSelectedServiceInMoServicesList", ex.Message, Erl())
         End Try
     End Sub
     Private Sub SaveServiceList()

@@ -83,7 +83,7 @@ Partial Public Class frmMain
             Next
 
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "SaveColumnWidth", ex.Message, Erl)
+            WriteToErrorLog(msModuleName, "LoadColumnWidth", ex.Message, Erl)
         End Try
 
     End Sub
@@ -199,7 +199,7 @@ Partial Public Class frmMain
             SaveProcessList()
 
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "AddProcessByNameToolStripMenuItem_Click", ex.Message, Erl)
+            WriteToErrorLog(msModuleName, "AddProcessByName", ex.Message, Erl)
         End Try
 
     End Sub
@@ -240,7 +240,7 @@ Partial Public Class frmMain
             End If
 
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "MarkAsShouldAlwaysRunToolStripMenuItem_Click", ex.Message, Erl)
+            WriteToErrorLog(msModuleName, "MarkAsShouldAlwaysRun", ex.Message, Erl)
         End Try
 
     End Sub

@@ -128,7 +128,7 @@ Partial Public Class frmMain
             End If
 
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "DeleteAutoScheduledTask", ex.Message, Erl())
+            WriteToErrorLog(msModuleName, "DeleteAutoStartTask", ex.Message, Erl())
         End Try
         Return bRetval
     End Function
@@ -219,7 +219,7 @@ Partial Public Class frmMain
 
             End If
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "DisableTheServiceToolStripMenuItem_Click", ex.Message, Erl())
+            WriteToErrorLog(msModuleName, "EnableTheServiceToolStripMenuItem_Click", ex.Message, Erl())
         End Try
     End Sub
 
@@ -536,7 +536,7 @@ Partial Public Class frmMain
 
             Next
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "RefreshProcessesList", ex.Message, Erl())
+            WriteToErrorLog(msModuleName, "ReformatProcessList", ex.Message, Erl())
         End Try
 
     End Sub

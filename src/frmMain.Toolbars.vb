@@ -44,7 +44,7 @@ Partial Public Class frmMain
             End If
 
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "cmdShowingProcesses_Click", ex.Message, Erl)
+            WriteToErrorLog(msModuleName, "cmdShowingUsage_Click", ex.Message, Erl)
         End Try
     End Sub
     Private Sub InsertDefaultsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles InsertDefaultsToolStripMenuItem.Click
@@ -162,7 +162,7 @@ Partial Public Class frmMain
             If chkUsage.Checked And cmdStatStop.Visible And Not cmdGo.Visible Then TimerUsage.Enabled = True Else TimerUsage.Enabled = False : ClearUsage()
 
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "chkProcesses_CheckedChanged", ex.Message, Erl)
+            WriteToErrorLog(msModuleName, "chkUsage_CheckedChanged", ex.Message, Erl)
         End Try
     End Sub
 #End Region

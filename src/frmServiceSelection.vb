@@ -178,7 +178,7 @@ Public Class frmServiceSelection
                 End If
             End If
         Catch myError As Exception
-            WriteToErrorLog(msModuleName, "txtFind_TextChanged", myError.Message, Erl)
+            WriteToErrorLog(msModuleName, "txtFind_KeyDown", myError.Message, Erl)
         End Try
     End Sub
 

@@ -390,7 +390,7 @@ errors:
             For Each MyTab As TabPage In oObject.TabPages
             Next
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "CheckToGreenOnCheck", ex.Message, Erl())
+            WriteToErrorLog(msModuleName, "TabToGreenOnChange", ex.Message, Erl())
         End Try
     End Sub
 
@@ -519,7 +519,7 @@ Done:
             iDefaultTop = MyForm.Top
             LoadFormPosition = True
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "SaveFormPosition", ex.Message, Erl())
+            WriteToErrorLog(msModuleName, "LoadFormPosition", ex.Message, Erl())
         End Try
     End Function
 
@@ -557,7 +557,7 @@ Done:
                 Loop Until i > 11300
             End If
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "ResizePanels", ex.Message, Erl())
+            WriteToErrorLog(msModuleName, "ResizePanelsWithListview", ex.Message, Erl())
         End Try
     End Sub
 
@@ -579,7 +579,7 @@ Done:
                 Next
             End If
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "ResizePanels", ex.Message, Erl())
+            WriteToErrorLog(msModuleName, "ResizeFormWithListview", ex.Message, Erl())
         End Try
     End Sub
 

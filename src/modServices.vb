@@ -238,7 +238,7 @@ Module modServices
 
             End If
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "LogOnAsServiceText", ex.Message, Erl)
+            WriteToErrorLog(msModuleName, "AllowLogOnAsServiceText", ex.Message, Erl)
         End Try
         Return sTemp
     End Function
@@ -269,7 +269,7 @@ Module modServices
                 IO.File.Delete(sFilePath)
             End If
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "SetExecutionPolicy", ex.Message, Erl)
+            WriteToErrorLog(msModuleName, "PowerShellSetExecutionPolicy", ex.Message, Erl)
         End Try
     End Sub
 
