@@ -328,23 +328,23 @@ Partial Public Class frmMain
                 If ShowLogOnAs Then
                     ServiceInformation.Name = sServiceName
                     If GetServiceInformations(ServiceInformation) Then
-                        li.SubItems(1).Text = ServiceInformation.Started
+                        li.SubItems(ListCol_Services.Running).Text = ServiceInformation.Started
                         li.BackColor = IIf(ServiceInformation.Started, Color.LightGreen, Color.LightPink)
                         If Not ServiceInformation.Started Then iFailedCount = iFailedCount + 1
-                        li.SubItems(2).Text = ServiceInformation.StartMode
-                        li.SubItems(3).Text = ServiceInformation.PathName
-                        li.SubItems(4).Text = ServiceInformation.StartName
+                        li.SubItems(ListCol_Services.Startup).Text = ServiceInformation.StartMode
+                        li.SubItems(ListCol_Services.Path).Text = ServiceInformation.PathName
+                        li.SubItems(ListCol_Services.LogOnAs).Text = ServiceInformation.StartName
                     End If
                 Else
-                    li.SubItems(4).Text = "Not Showing"
+                    li.SubItems(ListCol_Services.LogOnAs).Text = "Not Showing"
                     If ServiceIsRunning(li.Text, sPath) Then
-                        li.SubItems(1).Text = "True"
+                        li.SubItems(ListCol_Services.Running).Text = "True"
                         li.BackColor = Color.LightGreen
                     Else
                         If sPath = "Disabled" Then
                             li.BackColor = Color.LightYellow
                         Else
-                            li.SubItems(1).Text = "False"
+                            li.SubItems(ListCol_Services.Running).Text = "False"
                             li.BackColor = Color.LightPink
                             iFailedCount = iFailedCount + 1
                         End If
@@ -352,7 +352,7 @@ Partial Public Class frmMain
                     If sPath.Trim = "" Then
                         sPath = "Not Found"
                     End If
-                    li.SubItems(2).Text = sPath
+                    li.SubItems(ListCol_Services.Startup).Text = sPath
                     Call SetImagePath(li.Text, li)
                 End If
 
@@ -377,7 +377,7 @@ Partial Public Class frmMain
             Dim svcImagePath As String = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\services\" + sName, "ImagePath", "")
             If svcImagePath Is Nothing Then
             Else
-                li.SubItems(3).Text = svcImagePath
+                li.SubItems(ListCol_Services.Path).Text = svcImagePath
             End If
         Catch ex As Exception
             WriteToErrorLog(msModuleName, "SetImagePath", ex.Message, Erl())
@@ -395,7 +395,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub StartOrStopMyService(ByVal DoThis As frmServiceStatus.ServiceFunction_en)
         Try
-            Dim sServiceName As String = lstServices.SelectedItems(0).SubItems(0).Text
+            Dim sServiceName As String = lstServices.SelectedItems(0).SubItems(ListCol_Services.Name).Text
             Dim frm As New frmServiceStatus
             frm.LoadTheForm(sServiceName, DoThis, Me)
         Catch ex As Exception

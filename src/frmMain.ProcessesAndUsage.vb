@@ -128,9 +128,9 @@ Partial Public Class frmMain
     Private Sub lstServices_DoubleClick(sender As Object, e As EventArgs) Handles lstServices.DoubleClick
 
         If lstServices.SelectedItems.Count > 0 Then
-            ' Column 2 reads "Not Found" when the service is missing, and in that case no status
+            ' The Startup column reads "Not Found" when the service is missing, and in that case no status
             ' window is opened.
-            If lstServices.SelectedItems(0).SubItems(2).Text = "Not Found" Then
+            If lstServices.SelectedItems(0).SubItems(ListCol_Services.Startup).Text = "Not Found" Then
                 MsgBox("Service Is Not Fount")
                 Exit Sub
             End If
@@ -232,9 +232,9 @@ Partial Public Class frmMain
 
             If lstProcesses.SelectedItems.Count > 0 Then
 
-                ' Column 4 holds "Yes" or "No". Only the first selected row is changed, even when
+                ' The Always column holds "Yes" or "No". Only the first selected row is changed, even when
                 ' several are selected.
-                lstProcesses.SelectedItems(0).SubItems(4).Text = IIf(bYes, "Yes", "No")
+                lstProcesses.SelectedItems(0).SubItems(ListCol_Processes.Always).Text = IIf(bYes, "Yes", "No")
                 SaveProcessList()
 
             End If
@@ -281,7 +281,7 @@ Partial Public Class frmMain
 
     Private Sub lstProcesses_DoubleClick(sender As Object, e As EventArgs) Handles lstProcesses.DoubleClick
         If lstProcesses.SelectedItems.Count > 0 Then
-            frmKillProcesses.LoadTheForm(lstProcesses.SelectedItems(0).SubItems(0).Text, Me)
+            frmKillProcesses.LoadTheForm(lstProcesses.SelectedItems(0).SubItems(ListCol_Processes.Name).Text, Me)
         End If
     End Sub
 

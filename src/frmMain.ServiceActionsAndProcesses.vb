@@ -247,7 +247,7 @@ Partial Public Class frmMain
             If lstServices.SelectedItems.Count > 0 Then
                 Dim sPath As String
 
-                sPath = lstServices.SelectedItems(0).SubItems(3).Text
+                sPath = lstServices.SelectedItems(0).SubItems(ListCol_Services.Path).Text
 
                 sPath = sPath.Replace("""", "")
                 If sPath.Contains(" ") Or File.Exists(sPath) Then
@@ -281,7 +281,7 @@ Partial Public Class frmMain
             If lstServices.SelectedItems.Count > 0 Then
                 Dim sServiceName As String
 
-                sServiceName = lstServices.SelectedItems(0).SubItems(0).Text
+                sServiceName = lstServices.SelectedItems(0).SubItems(ListCol_Services.Name).Text
 
                 Dim sMessage As String = ""
                 sMessage = sMessage & "Use this function VERY carefully!" & vbNewLine
@@ -321,7 +321,7 @@ Partial Public Class frmMain
         Try
             If lstServices.Items.Count > 0 Then
                 For Each cListViewItem As ListViewItem In lstServices.Items
-                    If cListViewItem.SubItems(0).Text = sName Then
+                    If cListViewItem.SubItems(ListCol_Services.Name).Text = sName Then
                         cListViewItem.Remove()
                         Wait(1)
                         ' The XML file is rewritten after removal so the removed service does not
@@ -341,9 +341,9 @@ Partial Public Class frmMain
 
     Private Sub lstServices_MouseUp(sender As Object, e As MouseEventArgs) Handles lstServices.MouseUp
         If lstServices.SelectedItems.Count > 0 Then
-            Dim sStartup As String = lstServices.SelectedItems(0).SubItems(2).Text
+            Dim sStartup As String = lstServices.SelectedItems(0).SubItems(ListCol_Services.Startup).Text
 
-            ' Column 2 reading "Not Found" means there is no installed service to remove, so
+            ' The Startup column reading "Not Found" means there is no installed service to remove, so
             ' Uninstall is disabled.
             UninstallTheServiceToolStripMenuItem.Enabled = If(sStartup = "Not Found", False, True)
 
@@ -468,12 +468,12 @@ Partial Public Class frmMain
 
                 For Each oProcess As Process In aProcs
                     If sProcessName.ToUpper = oProcess.ProcessName.ToUpper Then
-                        dr(1) = "True"
+                        dr(ListCol_Processes.Running) = "True"
 
                         Dim iProcCount As Integer = Process.GetProcessesByName(oProcess.ProcessName).Length
 
 
-                        dr(2) = iProcCount
+                        dr(ListCol_Processes.Instance) = iProcCount
 
                         If Process.GetProcessesByName(oProcess.ProcessName).Length > 1 Then
                             Dim aoInstances() As Process = Process.GetProcessesByName(oProcess.ProcessName)
@@ -483,9 +483,9 @@ Partial Public Class frmMain
                                 sProcIDs = sProcIDs & oInstance.Id & ","
                             Next
                             sProcIDs = sProcIDs.Substring(0, sProcIDs.Length - 1)
-                            dr(3) = sProcIDs
+                            dr(ListCol_Processes.ID) = sProcIDs
                         Else
-                            dr(3) = oProcess.Id
+                            dr(ListCol_Processes.ID) = oProcess.Id
                         End If
 
                     End If
@@ -512,23 +512,23 @@ Partial Public Class frmMain
 
 
             For Each cListViewItem As ListViewItem In lstProcesses.Items
-                If cListViewItem.SubItems(1).Text = "True" Then
+                If cListViewItem.SubItems(ListCol_Processes.Running).Text = "True" Then
                     cListViewItem.BackColor = Color.LightGreen
                 End If
 
-                If MakeZeroIfNull(cListViewItem.SubItems(2).Text, "") > 0 Then
-                    If cListViewItem.SubItems(4).Text = "Yes" Then
+                If MakeZeroIfNull(cListViewItem.SubItems(ListCol_Processes.Instance).Text, "") > 0 Then
+                    If cListViewItem.SubItems(ListCol_Processes.Always).Text = "Yes" Then
                         cListViewItem.BackColor = Color.LightGreen
                     Else
                         cListViewItem.BackColor = Color.Aqua
                     End If
 
                 Else
-                    If cListViewItem.SubItems(2).Text = "0" Then
-                        cListViewItem.SubItems(3).Text = ""
+                    If cListViewItem.SubItems(ListCol_Processes.Instance).Text = "0" Then
+                        cListViewItem.SubItems(ListCol_Processes.ID).Text = ""
                     End If
 
-                    If cListViewItem.SubItems(2).Text = "0" And cListViewItem.SubItems(4).Text = "Yes" Then
+                    If cListViewItem.SubItems(ListCol_Processes.Instance).Text = "0" And cListViewItem.SubItems(ListCol_Processes.Always).Text = "Yes" Then
                         cListViewItem.BackColor = Color.LightPink
                     End If
                 End If
@@ -550,8 +550,8 @@ Partial Public Class frmMain
             For Each cListViewItem As ListViewItem In lstProcesses.Items
                 cListViewItem.BackColor = Color.LightYellow
 
-                cListViewItem.SubItems(1).Text = "False"
-                cListViewItem.SubItems(2).Text = CStr(0)
+                cListViewItem.SubItems(ListCol_Processes.Running).Text = "False"
+                cListViewItem.SubItems(ListCol_Processes.Instance).Text = CStr(0)
 
             Next
 
@@ -564,13 +564,13 @@ Partial Public Class frmMain
                     ' must omit it too.
                     If sProcessName.ToUpper = oProcess.ProcessName.ToUpper Then
                         cListViewItem.BackColor = Color.LightGreen
-                        cListViewItem.SubItems(1).Text = "True"
+                        cListViewItem.SubItems(ListCol_Processes.Running).Text = "True"
 
                         ' The count and the IDs come from a fresh query, so they can differ
                         ' slightly from the aProcs snapshot.
                         Dim iProcCount As Integer = Process.GetProcessesByName(oProcess.ProcessName).Length
 
-                        cListViewItem.SubItems(2).Text = CStr(iProcCount)
+                        cListViewItem.SubItems(ListCol_Processes.Instance).Text = CStr(iProcCount)
 
                         ' With several instances, the IDs are joined with commas, e.g. 412 and 988
                         ' give "412,988". The trailing comma is then cut off.
@@ -583,31 +583,31 @@ Partial Public Class frmMain
                             Next
                             sProcIDs = sProcIDs.Substring(0, sProcIDs.Length - 1)
 
-                            cListViewItem.SubItems(3).Text = sProcIDs
+                            cListViewItem.SubItems(ListCol_Processes.ID).Text = sProcIDs
 
                         Else
-                            cListViewItem.SubItems(3).Text = CStr(oProcess.Id)
+                            cListViewItem.SubItems(ListCol_Processes.ID).Text = CStr(oProcess.Id)
                         End If
 
                     End If
                 Next
 
-                ' Colours: green means running and column 4 is Yes, aqua means running and column
-                ' 4 is not Yes, pink means not running and column 4 is Yes. Rows that stay yellow
-                ' are not running and column 4 is not Yes.
-                If MakeZeroIfNull(cListViewItem.SubItems(2).Text, "") > 0 Then
-                    If cListViewItem.SubItems(4).Text = "Yes" Then
+                ' Colours: green means running and Always is Yes, aqua means running and Always
+                ' is not Yes, pink means not running and Always is Yes. Rows that stay yellow
+                ' are not running and Always is not Yes.
+                If MakeZeroIfNull(cListViewItem.SubItems(ListCol_Processes.Instance).Text, "") > 0 Then
+                    If cListViewItem.SubItems(ListCol_Processes.Always).Text = "Yes" Then
                         cListViewItem.BackColor = Color.LightGreen
                     Else
                         cListViewItem.BackColor = Color.Aqua
                     End If
 
                 Else
-                    If cListViewItem.SubItems(2).Text = "0" Then
-                        cListViewItem.SubItems(3).Text = ""
+                    If cListViewItem.SubItems(ListCol_Processes.Instance).Text = "0" Then
+                        cListViewItem.SubItems(ListCol_Processes.ID).Text = ""
                     End If
 
-                    If cListViewItem.SubItems(2).Text = "0" And cListViewItem.SubItems(4).Text = "Yes" Then
+                    If cListViewItem.SubItems(ListCol_Processes.Instance).Text = "0" And cListViewItem.SubItems(ListCol_Processes.Always).Text = "Yes" Then
                         cListViewItem.BackColor = Color.LightPink
 
                         ' Only the pink rows count toward the warning total shown in the status
@@ -638,15 +638,15 @@ Partial Public Class frmMain
         Try
             If lstProcesses.SelectedItems.Count > 0 Then
                 ' More than one instance goes to the selection form. A single instance is killed
-                ' by the ID in column 3, so that column must hold exactly one number.
-                If MakeZeroIfNull(lstProcesses.SelectedItems(0).SubItems(2).Text, "") > 1 Then
+                ' by its ID column, which must hold exactly one number.
+                If MakeZeroIfNull(lstProcesses.SelectedItems(0).SubItems(ListCol_Processes.Instance).Text, "") > 1 Then
                     frmKillProcesses.LoadTheForm(lstProcesses.SelectedItems(0).Text, Me)
 
                 Else
                     If ConfirmDeletion("Are you sure you want to kill " & lstProcesses.SelectedItems(0).Text) Then
                         ' An empty or comma-joined ID makes CInt throw, and the exception is
                         ' logged.
-                        Dim MyProcess As Process = Process.GetProcessById(CInt(lstProcesses.SelectedItems(0).SubItems(3).Text))
+                        Dim MyProcess As Process = Process.GetProcessById(CInt(lstProcesses.SelectedItems(0).SubItems(ListCol_Processes.ID).Text))
                         MyProcess.Kill()
                     End If
 

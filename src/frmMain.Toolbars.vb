@@ -289,9 +289,9 @@ Partial Public Class frmMain
 
                 Dim lsServiceName As String
 
-                ' Only the first selected row is used; subitem 0 is the row's own text, the
+                ' Only the first selected row is used; the Name column is the row's own text, the
                 ' service name.
-                lsServiceName = lstServices.SelectedItems(index:=0).SubItems(0).Text
+                lsServiceName = lstServices.SelectedItems(index:=0).SubItems(ListCol_Services.Name).Text
 
                 lsOutput = ""
 
@@ -314,9 +314,9 @@ Partial Public Class frmMain
 
     Private Sub FullServiceINFOToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FullServiceINFOToolStripMenuItem.Click
         If lstServices.SelectedItems.Count > 0 Then
-            ' Subitem 2 reading "Not Found" marks a service that was not found, so no detail form
+            ' The Startup column reading "Not Found" marks a service that was not found, so no detail form
             ' is opened for it.
-            If lstServices.SelectedItems(index:=0).SubItems(2).Text = "Not Found" Then
+            If lstServices.SelectedItems(index:=0).SubItems(ListCol_Services.Startup).Text = "Not Found" Then
                 MsgBox("Service Is Not Fount")
             Else
                 Call frmServiceFullInfo.LoadTheForm(lstServices.SelectedItems(index:=0).Text, Me)
