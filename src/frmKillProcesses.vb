@@ -62,8 +62,7 @@ Public Class frmKillProcesses
     Private Sub KillSelectedToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles KillSelectedToolStripMenuItem.Click
         Try
             If ListView1.SelectedItems.Count > 0 Then
-                Dim bContinue As Boolean = ConfirmDeletion("Are you sure you want to kill the selected processes?")
-                If bContinue Then
+                If ConfirmDeletion("Are you sure you want to kill the selected processes?") Then
                     For Each lbi As ListViewItem In ListView1.SelectedItems
                         ' Column 0 holds the process ID as text. A process that has already exited
                         ' or may not be killed is logged, and the remaining items are still killed.
@@ -88,8 +87,7 @@ Public Class frmKillProcesses
     Private Sub cmdKillThemAll_Click(sender As Object, e As EventArgs) Handles cmdKillThemAll.Click
         Try
             If ListView1.Items.Count > 0 Then
-                Dim bContinue As Boolean = ConfirmDeletion("Are you sure you want to kill all these processes?")
-                If bContinue Then
+                If ConfirmDeletion("Are you sure you want to kill all these processes?") Then
                     For Each lbi As ListViewItem In ListView1.Items
                         Try
                             Dim proc As Process = Process.GetProcessById(lbi.SubItems(0).Text)

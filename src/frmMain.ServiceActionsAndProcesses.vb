@@ -228,7 +228,7 @@ Partial Public Class frmMain
         Try
             ' Only a positive number is saved and applied. If the conversion fails, the exception
             ' is logged and the interval is left unchanged.
-            Dim iSeconds As Integer = CInt(MakeZeroIfNull(InputBox("Number of Seconds Between Refresh", , CStr(miServicesRefresh)), ""))
+            Dim iSeconds As Integer = MakeZeroIfNull(InputBox("Number of Seconds Between Refresh", , CStr(miServicesRefresh)), "")
 
             If iSeconds > 0 Then
                 WriteIni("Settings", "miServicesRefresh", CStr(iSeconds))
@@ -345,7 +345,7 @@ Partial Public Class frmMain
 
             ' The Startup column reading "Not Found" means there is no installed service to remove, so
             ' Uninstall is disabled.
-            UninstallTheServiceToolStripMenuItem.Enabled = If(sStartup = "Not Found", False, True)
+            UninstallTheServiceToolStripMenuItem.Enabled = sStartup <> "Not Found"
 
         End If
     End Sub
@@ -551,7 +551,7 @@ Partial Public Class frmMain
                 cListViewItem.BackColor = Color.LightYellow
 
                 cListViewItem.SubItems(ListCol_Processes.Running).Text = "False"
-                cListViewItem.SubItems(ListCol_Processes.Instance).Text = CStr(0)
+                cListViewItem.SubItems(ListCol_Processes.Instance).Text = "0"
 
             Next
 

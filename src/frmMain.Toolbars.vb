@@ -114,7 +114,7 @@ Partial Public Class frmMain
 
             cmdShowingServices.BackColor = IIf(chkServices.Checked, Color.LightGreen, SystemColors.Control)
 
-            cmdShowingServices.Text = IIf(chkServices.Checked, "Services", "Services")
+            cmdShowingServices.Text = "Services"
 
             SplitContainer1.Panel1Collapsed = Not chkServices.Checked
 
@@ -134,7 +134,7 @@ Partial Public Class frmMain
 
             cmdShowingProcesses.BackColor = IIf(chkProcesses.Checked, Color.LightGreen, SystemColors.Control)
 
-            cmdShowingProcesses.Text = IIf(chkProcesses.Checked, "Processes", "Processes")
+            cmdShowingProcesses.Text = "Processes"
 
             SplitContainer1.Panel2Collapsed = Not chkProcesses.Checked
 
@@ -152,7 +152,7 @@ Partial Public Class frmMain
         Try
             cmdShowingUsage.BackColor = IIf(chkUsage.Checked, Color.LightGreen, SystemColors.Control)
 
-            cmdShowingUsage.Text = IIf(chkUsage.Checked, "Usage", "Usage")
+            cmdShowingUsage.Text = "Usage"
 
             SplitContainer2.Panel2Collapsed = Not chkUsage.Checked
 
@@ -291,7 +291,7 @@ Partial Public Class frmMain
 
                 ' Only the first selected row is used; the Name column is the row's own text, the
                 ' service name.
-                lsServiceName = lstServices.SelectedItems(index:=0).SubItems(ListCol_Services.Name).Text
+                lsServiceName = lstServices.SelectedItems(0).SubItems(ListCol_Services.Name).Text
 
                 lsOutput = ""
 
@@ -299,7 +299,7 @@ Partial Public Class frmMain
                 ' to sc.exe. The command replaces the service's whole security descriptor with the
                 ' fixed SDDL string that follows. Output comes back in lsOutput and is shown only
                 ' when the call returns True.
-                If RunMyProcessAndReturnText("sc.exe", "sdset """ & lsServiceName.Replace("""", "") & """ D:(A;;CCLCSWLORC;;;AU)(A;;CCDCLCSWRPWPDTLOCRSDRCWDWO;;;BA)(A;;CCDCLCSWRPWPDTLOCRSDRCWDWO;;;SY)(A;;CCLCSWLORC;;;BU)S:(AU;FA;CCDCLCSWRPWPDTLOCRSDRCWDWO;;;WD)", lsOutput, 216000L) Then
+                If RunMyProcessAndReturnText("sc.exe", "sdset """ & lsServiceName.Replace("""", "") & """ D:(A;;CCLCSWLORC;;;AU)(A;;CCDCLCSWRPWPDTLOCRSDRCWDWO;;;BA)(A;;CCDCLCSWRPWPDTLOCRSDRCWDWO;;;SY)(A;;CCLCSWLORC;;;BU)S:(AU;FA;CCDCLCSWRPWPDTLOCRSDRCWDWO;;;WD)", lsOutput) Then
 
                     MsgBox(lsOutput)
 
@@ -316,10 +316,10 @@ Partial Public Class frmMain
         If lstServices.SelectedItems.Count > 0 Then
             ' The Startup column reading "Not Found" marks a service that was not found, so no detail form
             ' is opened for it.
-            If lstServices.SelectedItems(index:=0).SubItems(ListCol_Services.Startup).Text = "Not Found" Then
+            If lstServices.SelectedItems(0).SubItems(ListCol_Services.Startup).Text = "Not Found" Then
                 MsgBox("Service Is Not Fount")
             Else
-                Call frmServiceFullInfo.LoadTheForm(lstServices.SelectedItems(index:=0).Text, Me)
+                Call frmServiceFullInfo.LoadTheForm(lstServices.SelectedItems(0).Text, Me)
             End If
         End If
 

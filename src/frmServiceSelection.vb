@@ -127,10 +127,7 @@ Public Class frmServiceSelection
             If LoadServicesAsOpposedToProcesses Then
                 Dim myServices() As System.ServiceProcess.ServiceController = System.ServiceProcess.ServiceController.GetServices
                 For i As Integer = 0 To myServices.Length - 1
-                    Dim myListItem As New ListViewItem 'get the blank version
-                    ' Items.Add returns the row it created, which replaces the blank item made on
-                    ' the line above.
-                    myListItem = ListView1.Items.Add(myServices(i).ServiceName)
+                    Dim myListItem As ListViewItem = ListView1.Items.Add(myServices(i).ServiceName)
                     ' "Y" in the hidden Value column marks a service row. Process rows leave it
                     ' blank.
                     myListItem.SubItems.Add("Y")
@@ -140,8 +137,7 @@ Public Class frmServiceSelection
             Else 'get processes
                 Dim myProcesses() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcesses
                 For Each myProcess As System.Diagnostics.Process In myProcesses
-                    Dim myListItem As New ListViewItem 'get the blank version
-                    myListItem = ListView1.Items.Add(myProcess.ProcessName)
+                    Dim myListItem As ListViewItem = ListView1.Items.Add(myProcess.ProcessName)
                     myListItem.SubItems.Add("")
                     myListItem.SubItems.Add("")
                     myListItem.SubItems.Add(CStr(myProcess.Id))

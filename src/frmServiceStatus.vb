@@ -66,8 +66,8 @@ Public Class frmServiceStatus
 
             ' This centres the form over the caller. For example, with a caller width of 800 and a
             ' form width of 336, the form sits 232 pixels in from the caller's left edge.
-            Me.Left = CallingForm.Left + (((CallingForm.Width - Me.Width) / 2))
-            Me.Top = CallingForm.Top + (((CallingForm.Height - Me.Height) / 2))
+            Me.Left = CallingForm.Left + (CallingForm.Width - Me.Width) / 2
+            Me.Top = CallingForm.Top + (CallingForm.Height - Me.Height) / 2
 
             'Mark the error name
             msServiceName = ServiceName

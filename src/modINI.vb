@@ -22,7 +22,7 @@ Module modINI
     Private Declare Unicode Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringW" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
 
     Public Sub WriteIni(Section As String, ParamName As String, ParamVal As String)
-        Dim lRes As Integer = WritePrivateProfileString(Section, ParamName, ParamVal, gsIniFilePath)
+        WritePrivateProfileString(Section, ParamName, ParamVal, gsIniFilePath)
     End Sub
 
     Public Function ReadIni(Section As String, ParamName As String, ParamDefault As String) As String
@@ -37,7 +37,7 @@ Module modINI
     End Function
 
     Public Sub WriteToMyINI(Section As String, ParamName As String, ParamVal As String)
-        Dim lRes As Integer = WritePrivateProfileString(Section, ParamName, ParamVal, gsSecurityFile)
+        WritePrivateProfileString(Section, ParamName, ParamVal, gsSecurityFile)
     End Sub
 
     ''' <summary>
