@@ -1,5 +1,5 @@
 ''' <summary>
-''' The processes pane (jobs 21 to 28), on copies of sleep that each test starts under names of its
+''' The processes pane, on copies of sleep that each test starts under names of its
 ''' own.
 ''' </summary>
 Public Class ProcessTests

@@ -1,7 +1,7 @@
 Imports System.ServiceProcess
 
 ''' <summary>
-''' The services pane (jobs 8 to 20), on stand-in services that each test makes and removes.
+''' The services pane, on stand-in services that each test makes and removes.
 ''' </summary>
 Public Class ServiceTests
 

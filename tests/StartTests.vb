@@ -1,5 +1,5 @@
 ''' <summary>
-''' The start (job 1) and what it rests on: the kernel32 INI stand-in behind ReadIni and WriteIni,
+''' The start and what it rests on: the kernel32 INI stand-in behind ReadIni and WriteIni,
 ''' and the list files.
 ''' </summary>
 Public Class StartTests

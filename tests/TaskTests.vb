@@ -1,5 +1,5 @@
 ''' <summary>
-''' Start Automatically (job 7) and the clean-up of an old task at start, on the Task Scheduler and
+''' Start Automatically and the clean-up of an old task at start, on the Task Scheduler and
 ''' SCHTASKS stand-ins.
 ''' </summary>
 Public Class TaskTests

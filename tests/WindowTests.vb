@@ -1,5 +1,5 @@
 ''' <summary>
-''' The window (jobs 2 to 5) and the usage pane (job 29).
+''' The window and the usage pane.
 ''' </summary>
 Public Class WindowTests
 
