@@ -10,7 +10,6 @@ Imports System.Security.Permissions
 Imports System.Net
 
 Partial Public Class frmMain
-    Inherits System.Windows.Forms.Form
 
     Private msModuleName As String = "frmMain"
 

@@ -3,7 +3,6 @@ Imports System.ServiceProcess
 Imports Microsoft.Win32.TaskScheduler
 
 Partial Public Class frmMain
-    Inherits Form
 
 #Region "Processes"
 

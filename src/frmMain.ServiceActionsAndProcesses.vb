@@ -12,7 +12,6 @@ Imports Microsoft.Win32
 Imports System.ServiceProcess
 
 Partial Public Class frmMain
-    Inherits System.Windows.Forms.Form
 
 
     ''' <summary>

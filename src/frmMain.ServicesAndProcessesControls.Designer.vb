@@ -1,5 +1,4 @@
 Partial Class frmMain
-    Inherits System.Windows.Forms.Form
 
     Friend WithEvents ToolStrip1 As ToolStrip
     Friend WithEvents cmdSelectServices As ToolStripButton

@@ -1,5 +1,4 @@
 Partial Class frmMain
-    Inherits System.Windows.Forms.Form
 
     Friend WithEvents ToolStripMenuItem7 As ToolStripSeparator
     Friend WithEvents CancelToolStripMenuItem1 As ToolStripMenuItem

@@ -1,5 +1,4 @@
 Partial Class frmMain
-    Inherits System.Windows.Forms.Form
 
     Friend WithEvents InsertDefaultsToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents InsertVeeamToolStripMenuItem As ToolStripMenuItem

@@ -3,7 +3,6 @@ Imports Microsoft.Win32
 Imports System.Security.AccessControl
 
 Partial Public Class frmMain
-    Inherits System.Windows.Forms.Form
 
 #Region "Toolbar Buttons"
     Private Sub cmdShowingServices_Click(sender As Object, e As EventArgs) Handles cmdShowingServices.Click
