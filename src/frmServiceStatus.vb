@@ -122,7 +122,7 @@ Public Class frmServiceStatus
         Return bLoadTheForm_RET
     End Function
 
-    Private Function ReadFullInfo()
+    Private Sub ReadFullInfo()
         Try
 
 
@@ -159,7 +159,7 @@ Public Class frmServiceStatus
 
         End Try
 
-    End Function
+    End Sub
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
 
         Try
