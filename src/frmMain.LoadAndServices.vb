@@ -30,7 +30,7 @@ Partial Public Class frmMain
     Private miUsageRefresh As Integer = 3
 
     Private mbOkToSetWidth As Boolean = False
-    Private ShowLogOnAs As Boolean = False
+    Private mbShowLogOnAs As Boolean = False
 
     Private moDataTableServices As DataTable = New DataTable()
     Private moDataTableProcesses As DataTable = New DataTable()
@@ -56,7 +56,7 @@ Partial Public Class frmMain
             WriteToErrorLog(msModuleName, "SetDataTable", ex.Message, Erl())
         End Try
     End Sub
-    Private PageFileSize As Long = 0
+    Private mlPageFileSize As Long = 0
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             Dim sPassword As String
@@ -324,7 +324,7 @@ Partial Public Class frmMain
                 Dim sServiceName As String = li.Text
 
                 ServiceInformation = New ServiceInfo_struc
-                If ShowLogOnAs Then
+                If mbShowLogOnAs Then
                     ServiceInformation.Name = sServiceName
                     If GetServiceInformations(ServiceInformation) Then
                         li.SubItems(ListCol_Services.Running).Text = ServiceInformation.Started
@@ -374,8 +374,7 @@ Partial Public Class frmMain
     Private Sub SetImagePath(ByVal sName As String, ByRef li As ListViewItem)
         Try
             Dim svcImagePath As String = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\services\" + sName, "ImagePath", "")
-            If svcImagePath Is Nothing Then
-            Else
+            If svcImagePath IsNot Nothing Then
                 li.SubItems(ListCol_Services.Path).Text = svcImagePath
             End If
         Catch ex As Exception

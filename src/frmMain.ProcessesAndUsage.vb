@@ -148,8 +148,8 @@ Partial Public Class frmMain
 
         Try
 
-            ShowLogOnAs = Not ShowLogOnAs
-            cmdShowLogOnAs.BackColor = IIf(ShowLogOnAs, Color.LightGreen, SystemColors.Control)
+            mbShowLogOnAs = Not mbShowLogOnAs
+            cmdShowLogOnAs.BackColor = IIf(mbShowLogOnAs, Color.LightGreen, SystemColors.Control)
 
             Call RefreshTheServicesList()
 
@@ -376,7 +376,7 @@ Partial Public Class frmMain
     Private Sub InitializeUsage()
         Try
 
-            PageFileSize = GetPageFileSize()
+            mlPageFileSize = GetPageFileSize()
             SetDriveBar()
 
         Catch ex As Exception
@@ -415,7 +415,7 @@ Partial Public Class frmMain
 30:             NetworkSentAPerSecond = pcNetworkUpload.NextValue
                 HddActivityAPerSecond = pcHddActivity.NextValue
                 ' Paging File % Usage is a percentage from 0 to 100, which is why
-                ' ProgVirtual.Maximum is 100. The label treats PageFileSize as bytes: 25 and
+                ' ProgVirtual.Maximum is 100. The label treats mlPageFileSize as bytes: 25 and
                 ' 8589934592 bytes (8192 MB) show "2048 / 8192".
                 tmpvirtualMemory = pcPageFile.NextValue
 40:             tmpNetworkReceivedAPerSecond = pcNetworkUpload.NextValue
@@ -431,7 +431,7 @@ Partial Public Class frmMain
 120:            ProgMemory.Maximum = dMemoryTotalGB
 130:            ProgMemory.Value = dMemoryTotalGB - dMemoryAvailableGB
 
-160:            lblVirtual.Text = "Page File: " & CStr(Math.Round((tmpvirtualMemory / 100 * Math.Round(PageFileSize / (1024 * 1024), 2)), 2)) & " / " & CStr(Math.Round(PageFileSize / (1024 * 1024), 2))
+160:            lblVirtual.Text = "Page File: " & CStr(Math.Round((tmpvirtualMemory / 100 * Math.Round(mlPageFileSize / (1024 * 1024), 2)), 2)) & " / " & CStr(Math.Round(mlPageFileSize / (1024 * 1024), 2))
 170:            ProgVirtual.Maximum = 100
 180:            ProgVirtual.Value = tmpvirtualMemory
 

@@ -198,8 +198,7 @@ Module modProgram
             Using ts As New TaskService
                 Dim myTask As Microsoft.Win32.TaskScheduler.Task = ts.GetTask("\" & sScheduleTaskName)
 
-                If myTask Is Nothing Then
-                Else
+                If myTask IsNot Nothing Then
                     bTaskExists = True
                 End If
             End Using
